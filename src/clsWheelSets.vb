@@ -13,6 +13,15 @@ Public Class clsWheelSets
         Public Wheels() As clsWheel
         Public Name As String
 
+        ''' <summary>
+        ''' Reads back one of the set's own settings that writeWheelModeXmlStuff writes.
+        ''' </summary>
+        Public Sub loadFromXmlNode(ByVal node As XmlNode)
+            If node.Name = "setName" Then
+                Name = node.InnerText
+            End If
+        End Sub
+
     End Class
 
     Public Sub addSet(ByVal theName As String, ByVal wheel1 As clsWheel, ByVal wheel2 As clsWheel)
@@ -131,13 +140,13 @@ Public Class clsWheelSets
 
             For Each wheelNodeChild As System.Xml.XmlNode In theWheelNode.ChildNodes
                 Dim tempWheel As New clsWheel
-                If wheelNodeChild.Name = "wheelMode" Then
+                If wheelNodeChild.Name = "Wheels" Then
 
                     For Each childNode As XmlNode In wheelNodeChild.ChildNodes
-                        If childNode.Name = "wheelSpots" Then
+                        If childNode.Name = "Item" Then
                             tempWheel.loadWheelSpotsFromXmlNode(childNode)
                         End If
-                        If childNode.Name = "buttonSpots" Then
+                        If childNode.Name = "ButtonSpot" Then
                             tempWheel.loadButtonSpotsFromXmlNode(childNode)
                         End If
 

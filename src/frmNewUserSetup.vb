@@ -24,12 +24,12 @@ Public Class frmNewUserSetup
     ''' </summary>
     Private Sub frmNewUserSetup_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Try
-            GuideLeft.Close()
-            GuideRight.Hide()
+            My.Forms.AboutForm.Close()
+            My.Forms.frmSpeedWheelViewer.Hide()
         Catch
 
         End Try
-        GuideRight.tmrPollJoystick.Enabled = False
+        My.Forms.frmSpeedWheelViewer.PollTimer.Enabled = False
 
         PopulateArray()
 
@@ -59,8 +59,8 @@ Public Class frmNewUserSetup
         listOfButtonsToPress.Add(New ButtonPrompt(StringTable.cg(-945323824), StringTable.cg(-945323824), RightShiftLabel))
     End Sub
     Private Sub frmNewUserSetup_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles MyBase.FormClosing
-        GuideRight.Show()
-        GuideRight.tmrPollJoystick.Enabled = True
+        My.Forms.frmSpeedWheelViewer.Show()
+        My.Forms.frmSpeedWheelViewer.PollTimer.Enabled = True
     End Sub
 
     Private Sub PollJoystickTimer_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PollJoystickTimer.Tick
@@ -136,58 +136,58 @@ Public Class frmNewUserSetup
             If button.Caption.ToUpper().Contains("TRIGGER") Then
                 ' The index is looked up once in the selected left wheel and reused for every set,
                 ' so all sets must list their spots in the same order.
-                Dim indexForWheelSetButtonLeft As Integer = clsWheel.FindButtonIndexFromButtonSpotName(GuideRight.selectedLeftWheel.theListOfButtonSpots, "TRIGGER_LEFT")
-                changeTriggersButtonSetting(GuideRight.wheelSets, indexForWheelSetButtonLeft, button.AssignedInput)
-                indexForWheelSetButtonLeft = clsWheel.FindButtonIndexFromButtonSpotName(GuideRight.selectedLeftWheel.theListOfButtonSpots, "TRIGGER_RIGHT")
-                changeTriggersButtonSetting(GuideRight.wheelSets, indexForWheelSetButtonLeft, button.AssignedInput)
+                Dim indexForWheelSetButtonLeft As Integer = clsWheel.FindButtonIndexFromButtonSpotName(My.Forms.frmSpeedWheelViewer.selectedLeftWheel.theListOfButtonSpots, "TRIGGER_LEFT")
+                changeTriggersButtonSetting(My.Forms.frmSpeedWheelViewer.wheelSets, indexForWheelSetButtonLeft, button.AssignedInput)
+                indexForWheelSetButtonLeft = clsWheel.FindButtonIndexFromButtonSpotName(My.Forms.frmSpeedWheelViewer.selectedLeftWheel.theListOfButtonSpots, "TRIGGER_RIGHT")
+                changeTriggersButtonSetting(My.Forms.frmSpeedWheelViewer.wheelSets, indexForWheelSetButtonLeft, button.AssignedInput)
             ElseIf button.Caption.ToUpper().Contains("SHOULDER") Then
-                Dim indexForWheelSetButtonLeft As Integer = clsWheel.FindButtonIndexFromButtonSpotName(GuideRight.selectedLeftWheel.theListOfButtonSpots, "SHOULDER_LEFT")
-                changeTriggersButtonSetting(GuideRight.wheelSets, indexForWheelSetButtonLeft, button.AssignedInput)
-                indexForWheelSetButtonLeft = clsWheel.FindButtonIndexFromButtonSpotName(GuideRight.selectedLeftWheel.theListOfButtonSpots, "SHOULDER_RIGHT")
-                changeTriggersButtonSetting(GuideRight.wheelSets, indexForWheelSetButtonLeft, button.AssignedInput)
+                Dim indexForWheelSetButtonLeft As Integer = clsWheel.FindButtonIndexFromButtonSpotName(My.Forms.frmSpeedWheelViewer.selectedLeftWheel.theListOfButtonSpots, "SHOULDER_LEFT")
+                changeTriggersButtonSetting(My.Forms.frmSpeedWheelViewer.wheelSets, indexForWheelSetButtonLeft, button.AssignedInput)
+                indexForWheelSetButtonLeft = clsWheel.FindButtonIndexFromButtonSpotName(My.Forms.frmSpeedWheelViewer.selectedLeftWheel.theListOfButtonSpots, "SHOULDER_RIGHT")
+                changeTriggersButtonSetting(My.Forms.frmSpeedWheelViewer.wheelSets, indexForWheelSetButtonLeft, button.AssignedInput)
             ElseIf button.Caption.ToUpper().Contains("PAUSE") Then
-                Dim indexForWheelSetButtonLeft As Integer = clsWheel.FindButtonIndexFromButtonSpotName(GuideRight.selectedLeftWheel.theListOfButtonSpots, "PAUSE")
-                changeTriggersButtonSetting(GuideRight.wheelSets, indexForWheelSetButtonLeft, button.AssignedInput)
-                indexForWheelSetButtonLeft = clsWheel.FindButtonIndexFromButtonSpotName(GuideRight.selectedLeftWheel.theListOfButtonSpots, "START")
-                changeTriggersButtonSetting(GuideRight.wheelSets, indexForWheelSetButtonLeft, button.AssignedInput)
+                Dim indexForWheelSetButtonLeft As Integer = clsWheel.FindButtonIndexFromButtonSpotName(My.Forms.frmSpeedWheelViewer.selectedLeftWheel.theListOfButtonSpots, "PAUSE")
+                changeTriggersButtonSetting(My.Forms.frmSpeedWheelViewer.wheelSets, indexForWheelSetButtonLeft, button.AssignedInput)
+                indexForWheelSetButtonLeft = clsWheel.FindButtonIndexFromButtonSpotName(My.Forms.frmSpeedWheelViewer.selectedLeftWheel.theListOfButtonSpots, "START")
+                changeTriggersButtonSetting(My.Forms.frmSpeedWheelViewer.wheelSets, indexForWheelSetButtonLeft, button.AssignedInput)
             ElseIf button.Caption.ToUpper().Contains("START") Then
-                Dim indexForWheelSetButtonLeft As Integer = clsWheel.FindButtonIndexFromButtonSpotName(GuideRight.selectedLeftWheel.theListOfButtonSpots, "LEFT_THUMBSTICK_BUTTON")
-                changeTriggersButtonSetting(GuideRight.wheelSets, indexForWheelSetButtonLeft, button.AssignedInput)
-                indexForWheelSetButtonLeft = clsWheel.FindButtonIndexFromButtonSpotName(GuideRight.selectedLeftWheel.theListOfButtonSpots, "BACK")
-                changeTriggersButtonSetting(GuideRight.wheelSets, indexForWheelSetButtonLeft, button.AssignedInput)
+                Dim indexForWheelSetButtonLeft As Integer = clsWheel.FindButtonIndexFromButtonSpotName(My.Forms.frmSpeedWheelViewer.selectedLeftWheel.theListOfButtonSpots, "LEFT_THUMBSTICK_BUTTON")
+                changeTriggersButtonSetting(My.Forms.frmSpeedWheelViewer.wheelSets, indexForWheelSetButtonLeft, button.AssignedInput)
+                indexForWheelSetButtonLeft = clsWheel.FindButtonIndexFromButtonSpotName(My.Forms.frmSpeedWheelViewer.selectedLeftWheel.theListOfButtonSpots, "BACK")
+                changeTriggersButtonSetting(My.Forms.frmSpeedWheelViewer.wheelSets, indexForWheelSetButtonLeft, button.AssignedInput)
             ElseIf button.Caption.ToUpper().Contains("Y") Then
-                Dim indexForWheelSetButtonLeft As Integer = clsWheel.FindButtonIndexFromButtonSpotName(GuideRight.selectedLeftWheel.theListOfButtonSpots, "POV_LEFT")
-                changeTriggersButtonSetting(GuideRight.wheelSets, indexForWheelSetButtonLeft, button.AssignedInput)
-                indexForWheelSetButtonLeft = clsWheel.FindButtonIndexFromButtonSpotName(GuideRight.selectedLeftWheel.theListOfButtonSpots, "POV_RIGHT")
-                changeTriggersButtonSetting(GuideRight.wheelSets, indexForWheelSetButtonLeft, button.AssignedInput)
+                Dim indexForWheelSetButtonLeft As Integer = clsWheel.FindButtonIndexFromButtonSpotName(My.Forms.frmSpeedWheelViewer.selectedLeftWheel.theListOfButtonSpots, "POV_LEFT")
+                changeTriggersButtonSetting(My.Forms.frmSpeedWheelViewer.wheelSets, indexForWheelSetButtonLeft, button.AssignedInput)
+                indexForWheelSetButtonLeft = clsWheel.FindButtonIndexFromButtonSpotName(My.Forms.frmSpeedWheelViewer.selectedLeftWheel.theListOfButtonSpots, "POV_RIGHT")
+                changeTriggersButtonSetting(My.Forms.frmSpeedWheelViewer.wheelSets, indexForWheelSetButtonLeft, button.AssignedInput)
             ElseIf button.Caption.ToUpper().Contains("X") Then
-                Dim indexForWheelSetButtonLeft As Integer = clsWheel.FindButtonIndexFromButtonSpotName(GuideRight.selectedLeftWheel.theListOfButtonSpots, StringTable.cg(-945317310))
-                changeTriggersButtonSetting(GuideRight.wheelSets, indexForWheelSetButtonLeft, button.AssignedInput)
-                indexForWheelSetButtonLeft = clsWheel.FindButtonIndexFromButtonSpotName(GuideRight.selectedLeftWheel.theListOfButtonSpots, StringTable.cg(-945317293))
-                changeTriggersButtonSetting(GuideRight.wheelSets, indexForWheelSetButtonLeft, button.AssignedInput)
+                Dim indexForWheelSetButtonLeft As Integer = clsWheel.FindButtonIndexFromButtonSpotName(My.Forms.frmSpeedWheelViewer.selectedLeftWheel.theListOfButtonSpots, StringTable.cg(-945317310))
+                changeTriggersButtonSetting(My.Forms.frmSpeedWheelViewer.wheelSets, indexForWheelSetButtonLeft, button.AssignedInput)
+                indexForWheelSetButtonLeft = clsWheel.FindButtonIndexFromButtonSpotName(My.Forms.frmSpeedWheelViewer.selectedLeftWheel.theListOfButtonSpots, StringTable.cg(-945317293))
+                changeTriggersButtonSetting(My.Forms.frmSpeedWheelViewer.wheelSets, indexForWheelSetButtonLeft, button.AssignedInput)
             ElseIf button.Caption.ToUpper().Contains("B") Then
-                Dim indexForWheelSetButtonLeft As Integer = clsWheel.FindButtonIndexFromButtonSpotName(GuideRight.selectedLeftWheel.theListOfButtonSpots, StringTable.cg(-945317186))
-                changeTriggersButtonSetting(GuideRight.wheelSets, indexForWheelSetButtonLeft, button.AssignedInput)
-                indexForWheelSetButtonLeft = clsWheel.FindButtonIndexFromButtonSpotName(GuideRight.selectedLeftWheel.theListOfButtonSpots, StringTable.cg(-945317198))
-                changeTriggersButtonSetting(GuideRight.wheelSets, indexForWheelSetButtonLeft, button.AssignedInput)
+                Dim indexForWheelSetButtonLeft As Integer = clsWheel.FindButtonIndexFromButtonSpotName(My.Forms.frmSpeedWheelViewer.selectedLeftWheel.theListOfButtonSpots, StringTable.cg(-945317186))
+                changeTriggersButtonSetting(My.Forms.frmSpeedWheelViewer.wheelSets, indexForWheelSetButtonLeft, button.AssignedInput)
+                indexForWheelSetButtonLeft = clsWheel.FindButtonIndexFromButtonSpotName(My.Forms.frmSpeedWheelViewer.selectedLeftWheel.theListOfButtonSpots, StringTable.cg(-945317198))
+                changeTriggersButtonSetting(My.Forms.frmSpeedWheelViewer.wheelSets, indexForWheelSetButtonLeft, button.AssignedInput)
             ElseIf button.Caption.ToUpper().Contains(StringTable.cg(-945317224)) Then
-                Dim indexForWheelSetButtonLeft As Integer = clsWheel.FindButtonIndexFromButtonSpotName(GuideRight.selectedLeftWheel.theListOfButtonSpots, StringTable.cg(-945317142))
-                changeTriggersButtonSetting(GuideRight.wheelSets, indexForWheelSetButtonLeft, button.AssignedInput)
-                indexForWheelSetButtonLeft = clsWheel.FindButtonIndexFromButtonSpotName(GuideRight.selectedLeftWheel.theListOfButtonSpots, StringTable.cg(-945317224))
-                changeTriggersButtonSetting(GuideRight.wheelSets, indexForWheelSetButtonLeft, button.AssignedInput)
+                Dim indexForWheelSetButtonLeft As Integer = clsWheel.FindButtonIndexFromButtonSpotName(My.Forms.frmSpeedWheelViewer.selectedLeftWheel.theListOfButtonSpots, StringTable.cg(-945317142))
+                changeTriggersButtonSetting(My.Forms.frmSpeedWheelViewer.wheelSets, indexForWheelSetButtonLeft, button.AssignedInput)
+                indexForWheelSetButtonLeft = clsWheel.FindButtonIndexFromButtonSpotName(My.Forms.frmSpeedWheelViewer.selectedLeftWheel.theListOfButtonSpots, StringTable.cg(-945317224))
+                changeTriggersButtonSetting(My.Forms.frmSpeedWheelViewer.wheelSets, indexForWheelSetButtonLeft, button.AssignedInput)
             Else
-                Dim indexForWheelSetButtonLeft As Integer = clsWheel.FindButtonIndexFromButtonSpotName(GuideRight.selectedLeftWheel.theListOfButtonSpots, button.SpotName)
-                Dim theCaption As String = GuideRight.selectedLeftWheel.theListOfButtonSpots(indexForWheelSetButtonLeft).ButtonImg
-                changeTriggersButtonSetting(GuideRight.wheelSets, indexForWheelSetButtonLeft, button.AssignedInput)
+                Dim indexForWheelSetButtonLeft As Integer = clsWheel.FindButtonIndexFromButtonSpotName(My.Forms.frmSpeedWheelViewer.selectedLeftWheel.theListOfButtonSpots, button.SpotName)
+                Dim theCaption As String = My.Forms.frmSpeedWheelViewer.selectedLeftWheel.theListOfButtonSpots(indexForWheelSetButtonLeft).ButtonImg
+                changeTriggersButtonSetting(My.Forms.frmSpeedWheelViewer.wheelSets, indexForWheelSetButtonLeft, button.AssignedInput)
             End If
         Next
         ' Both files are written to the application directory before the help file opens.
         AppState.Joystick.saveJoystickSettings(My.Application.Info.DirectoryPath + "\joystickXml.xml")
-        GuideRight.wheelSets.saveSetsAll(My.Application.Info.DirectoryPath)
-        GuideRight.checkRightStickZ()
+        My.Forms.frmSpeedWheelViewer.wheelSets.saveSetsAll(My.Application.Info.DirectoryPath & IO.Path.DirectorySeparatorChar)
+        My.Forms.frmSpeedWheelViewer.checkRightStickZ()
 
         ' Opens the keyword index of the help file at "Joystick Setup", then closes this form,
-        ' which restores GuideRight.
+        ' which restores My.Forms.frmSpeedWheelViewer.
         System.Windows.Forms.Help.ShowHelp(Me, Windows.Forms.Application.StartupPath() + "\SpeedWheel.chm", HelpNavigator.KeywordIndex, "Joystick Setup")
         Me.Close()
     End Sub

@@ -76,8 +76,8 @@ Public Class frmSpeedWheelViewer
 
             ' If the first set lacks two wheels, the error is shown and Load carries on with these
             ' wheels left Nothing.
-            Me.selectedLeftWheel = wheelSets.wheelSetList(0).wheelsInSet(0)
-            Me.selectedRightWheel = wheelSets.wheelSetList(0).wheelsInSet(1)
+            Me.selectedLeftWheel = wheelSets.wheelSetList(0).Wheels(0)
+            Me.selectedRightWheel = wheelSets.wheelSetList(0).Wheels(1)
             checkRightStickZ()
 
         Catch ex As Exception
@@ -118,7 +118,7 @@ Public Class frmSpeedWheelViewer
 
             'If the joystick is not null and the file manipulation class determines that it is the first time run then run the first time configuration
             If Joystick.joystickInner IsNot Nothing AndAlso fileManipulation.isFirstTime(My.Application.Info.DirectoryPath & StringTable.cg(-945319127)) Then
-                My.Forms.frmSpeedWheelFirstTimeConfiguringForm.ShowDialog()
+                My.Forms.frmNewUserSetup.ShowDialog()
             End If
 
             ' Timers start only after the modal first-time dialog closes, so the stick is not
@@ -152,8 +152,8 @@ Public Class frmSpeedWheelViewer
 
             Try
                 wheelSets.getNextSet()
-                selectedLeftWheel = wheelSets.wheelSetList(wheelSets.selectedSet).wheelsInSet(0)
-                selectedRightWheel = wheelSets.wheelSetList(wheelSets.selectedSet).wheelsInSet(1)
+                selectedLeftWheel = wheelSets.wheelSetList(wheelSets.selectedSet).Wheels(0)
+                selectedRightWheel = wheelSets.wheelSetList(wheelSets.selectedSet).Wheels(1)
 
             Catch ex As Exception
 
@@ -196,7 +196,7 @@ Public Class frmSpeedWheelViewer
         'ok validation if they clicked on the examples button
         Dim helpButton As Point = New Point(477, 222)
         If clsGraphicsPlaz.InsideRange2D(helpButton, New Point(535, 248), oldLocation) Then
-            My.Forms.frmSpeedWheelExamplesForm.Show()
+            My.Forms.AboutForm.Show()
         End If
 
         'OK VALIDATION IF THEY CLICKED ON THE TIPS BUTTON
@@ -209,7 +209,7 @@ Public Class frmSpeedWheelViewer
         'Ok validation if they clicked the options button
         Dim changeTypingModeButton As Point = New Point(134, 263)
         If clsGraphicsPlaz.InsideRange2D(changeTypingModeButton, New Point(268, 288), oldLocation) Then
-            My.Forms.frmSpeedWheelSetupForm.ShowDialog()
+            My.Forms.frmNewUserSetup.ShowDialog()
         End If
 
         Dim changeShapeButton As Point = New Point(0, 263)
@@ -266,6 +266,7 @@ Public Class frmSpeedWheelViewer
         autoCompleteList.AddRange(bufferList.ToArray())
 
         autoCompleteList.Insert(0, buffer)
+        drawAutoCompleteList(g, theFont, x, y, direction, backColor, foreColor, autoCompleteList)
 
         ' Sets whose upper-cased name contains this marker are handled as mouse sets here and in
         ' checkForButtons, checkForMovement and performButtonPress. Renaming a set changes its
@@ -772,12 +773,12 @@ Public Class frmSpeedWheelViewer
 
     Private Sub SettingsToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
 
-        My.Forms.frmSpeedWheelWheelCalibration.Show()
+        My.Forms.frmNewUserSetup.Show()
     End Sub
 
     Private Sub SpeedWheelSetupToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
 
-        My.Forms.frmSpeedWheelSetupForm.Show()
+        My.Forms.frmNewUserSetup.Show()
 
 
     End Sub
@@ -835,12 +836,12 @@ Public Class frmSpeedWheelViewer
     Private Sub selectWheelSet(ByVal setIndex As Integer)
         Try
             wheelSets.selectedSet = setIndex
-            selectedLeftWheel = wheelSets.wheelSetList(wheelSets.selectedSet).wheelsInSet(0)
-            selectedRightWheel = wheelSets.wheelSetList(wheelSets.selectedSet).wheelsInSet(1)
+            selectedLeftWheel = wheelSets.wheelSetList(wheelSets.selectedSet).Wheels(0)
+            selectedRightWheel = wheelSets.wheelSetList(wheelSets.selectedSet).Wheels(1)
         Catch ex As Exception
             wheelSets.selectedSet = 0
-            selectedLeftWheel = wheelSets.wheelSetList(wheelSets.selectedSet).wheelsInSet(0)
-            selectedRightWheel = wheelSets.wheelSetList(wheelSets.selectedSet).wheelsInSet(1)
+            selectedLeftWheel = wheelSets.wheelSetList(wheelSets.selectedSet).Wheels(0)
+            selectedRightWheel = wheelSets.wheelSetList(wheelSets.selectedSet).Wheels(1)
         End Try
     End Sub
 
