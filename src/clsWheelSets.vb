@@ -128,7 +128,9 @@ Public Class clsWheelSets
         Dim wheels As New List(Of clsWheel)
 
         ' Files are decoded as Shift-JIS, while saveSetsAll writes them as UTF-16.
-        theDoc.Load(New StreamReader(sPath, System.Text.Encoding.GetEncoding("shift-jis")))
+        Using reader As New StreamReader(sPath, System.Text.Encoding.GetEncoding("shift-jis"))
+            theDoc.Load(reader)
+        End Using
         ' Without a wheelSetAllSets element this yields Nothing, and reading its children below
         ' throws.
         theWheelNode = theDoc.GetElementsByTagName("wheelSetAllSets")(0)
