@@ -101,9 +101,10 @@ Public Class clsWheelSets
 
     Public Sub LoadSetsAndWheels(ByVal sPath As String, ByVal wheelSet As clsWheelSets)
 
-        ' Load all the xml files from folder into sets and wheel sets
+        ' Load all the set files from folder into sets and wheel sets: saveSetsAll names them
+        ' wheelSet<n>.xml, and the controller settings (joystickXml.xml) sit in the same folder
 
-        Dim di As String() = Directory.GetFiles(sPath, "*.xml")
+        Dim di As String() = Directory.GetFiles(sPath, "wheelSet*.xml")
 
 
         ' Each file becomes one set appended to the current list, which is not cleared first.
