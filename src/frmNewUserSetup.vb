@@ -66,11 +66,12 @@ Public Class frmNewUserSetup
     Private Sub PollJoystickTimer_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PollJoystickTimer.Tick
 
         If AppState.Joystick.isWorking() Then
-            ' The tolerance is raised to 900 only for this read and set back at the end of each
-            ' tick.
+            ' The tolerance is raised to 900 only for this read and set back right after it, before
+            ' the OK handler below saves the controller settings.
             Dim theOldTolerance As Long = AppState.Joystick.movementTolerance
             AppState.Joystick.movementTolerance = 900
             Dim theButtonList As List(Of String) = AppState.Joystick.getButtonsAndAxiesDownList()
+            AppState.Joystick.movementTolerance = theOldTolerance
             If theButtonList.Count > 0 Then
                 ' The timer fires repeatedly while a button is held. Requiring the first input to
                 ' differ from the one stored for the previous prompt keeps one press from filling
@@ -105,7 +106,6 @@ Public Class frmNewUserSetup
                     End If
                 End If
             End If
-            AppState.Joystick.movementTolerance = theOldTolerance
         End If
     End Sub
     ''' <summary>
