@@ -101,9 +101,10 @@ Public Class clsWheelSets
 
     Public Sub LoadSetsAndWheels(ByVal sPath As String, ByVal wheelSet As clsWheelSets)
 
-        ' Load all the xml files from folder into sets and wheel sets
+        ' Load all the set files from folder into sets and wheel sets: saveSetsAll names them
+        ' wheelSet<n>.xml, and the controller settings (joystickXml.xml) sit in the same folder
 
-        Dim di As String() = Directory.GetFiles(sPath, "*.xml")
+        Dim di As String() = Directory.GetFiles(sPath, "wheelSet*.xml")
 
 
         ' Each file becomes one set appended to the current list, which is not cleared first.
@@ -128,7 +129,9 @@ Public Class clsWheelSets
         Dim wheels As New List(Of clsWheel)
 
         ' Files are decoded as Shift-JIS, while saveSetsAll writes them as UTF-16.
-        theDoc.Load(New StreamReader(sPath, System.Text.Encoding.GetEncoding("shift-jis")))
+        Using reader As New StreamReader(sPath, System.Text.Encoding.GetEncoding("shift-jis"))
+            theDoc.Load(reader)
+        End Using
         ' Without a wheelSetAllSets element this yields Nothing, and reading its children below
         ' throws.
         theWheelNode = theDoc.GetElementsByTagName("wheelSetAllSets")(0)
