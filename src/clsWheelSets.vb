@@ -104,6 +104,8 @@ Public Class clsWheelSets
         ' Load all the xml files from folder into sets and wheel sets
 
         Dim di As String() = Directory.GetFiles(sPath, "*.xml")
+        ' By name, as Windows lists them: Mono lists a folder in the file system's own order.
+        Array.Sort(di)
 
 
         ' Each file becomes one set appended to the current list, which is not cleared first.
