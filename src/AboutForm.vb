@@ -11,22 +11,24 @@ Partial Class AboutForm
 
     End Sub
 
+    ' Each link hands its address to the desktop's URL handler, xdg-open: Mono's shell execute
+    ' opens no web or mail address by itself.
     Private Sub lblSupportForm_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles lblSupportForm.Click
-        System.Diagnostics.Process.Start("http://www.support-board.example/PublicForum/viewforum.php?t=5520")
+        System.Diagnostics.Process.Start("xdg-open", "http://www.support-board.example/PublicForum/viewforum.php?t=5520")
     End Sub
 
     Private Sub lblEmail_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles lblEmail.Click
-        ' The mailto URI goes to the shell, so it opens the user's default mail client rather than
-        ' a browser.
-        System.Diagnostics.Process.Start("mailTo:support@mail.example")
+        ' The mailto URI goes to the desktop's URL handler, so it opens the user's default mail
+        ' client rather than a browser.
+        System.Diagnostics.Process.Start("xdg-open", "mailTo:support@mail.example")
     End Sub
 
     Private Sub lblWebsite_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles lblWebsite.Click
-        System.Diagnostics.Process.Start("http://www.author-site.example")
+        System.Diagnostics.Process.Start("xdg-open", "http://www.author-site.example")
     End Sub
 
     Private Sub lblForum_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles lblForum.Click
-        System.Diagnostics.Process.Start("https://www.facebook.com/example.author")
+        System.Diagnostics.Process.Start("xdg-open", "https://www.facebook.com/example.author")
     End Sub
 
     Private Sub lblVersion_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles lblVersion.Click
@@ -38,7 +40,7 @@ Partial Class AboutForm
     End Sub
 
     Private Sub lblVideos_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles lblVideos.Click
-        System.Diagnostics.Process.Start("http://www.youtube.com/user/ExampleChannel/")
+        System.Diagnostics.Process.Start("xdg-open", "http://www.youtube.com/user/ExampleChannel/")
     End Sub
 
 End Class
