@@ -105,6 +105,8 @@ Public Class clsWheelSets
         ' wheelSet<n>.xml, and the controller settings (joystickXml.xml) sit in the same folder
 
         Dim di As String() = Directory.GetFiles(sPath, "wheelSet*.xml")
+        ' By name, as Windows lists them: Mono lists a folder in the file system's own order.
+        Array.Sort(di)
 
 
         ' Each file becomes one set appended to the current list, which is not cleared first.
