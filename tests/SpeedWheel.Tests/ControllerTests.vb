@@ -139,10 +139,7 @@ Public Class ControllerTests
     Public Sub FunctionSpotsToggleCapitalsPressSpaceSendKeystrokesAndSwitchSets()
         Dim overlay As SpeedWheel.frmSpeedWheelViewer = Typing("Letters", "Other")
         Dim sets As List(Of SpeedWheel.clsWheelSets.WheelSet) = overlay.wheelSets.wheelSetList
-        ' Set-switch spots are matched by their name; the second set leaves the Z axis free.
-        For Each spot As ButtonSpot In sets(0).Wheels(0).theListOfButtonSpots
-            If spot.buttonJoystickName = "POV90" Then spot.buttonSpotName = "-945319670-945319582"
-        Next
+        ' The second set switches to a missing set and leaves the Z axis free.
         For Each spot As ButtonSpot In sets(1).Wheels(0).theListOfButtonSpots
             If spot.buttonJoystickName = "POV270" Then spot.buttonSpotName = "-945319670-945319601"
             If spot.buttonJoystickName.StartsWith("ZA") Then spot.buttonJoystickName = String.Empty
