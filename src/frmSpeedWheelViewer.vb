@@ -266,7 +266,6 @@ Public Class frmSpeedWheelViewer
         autoCompleteList.AddRange(bufferList.ToArray())
 
         autoCompleteList.Insert(0, buffer)
-        drawAutoCompleteList(g, theFont, x, y, direction, backColor, foreColor, autoCompleteList)
 
         ' Sets whose upper-cased name contains this marker are handled as mouse sets here and in
         ' checkForButtons, checkForMovement and performButtonPress. Renaming a set changes its
@@ -301,6 +300,9 @@ Public Class frmSpeedWheelViewer
             drawRectangleWithTextContainedInAutoLayouting(g, StringTable.cg(-945319335), str, x, y, 0 + 150 + 180, 0 + 150 - 40, direction, Color.FromArgb(175, Color.LightGreen), foreColor, False)
             drawRectangleWithTextContainedInAutoLayouting(g, StringTable.cg(-945319237), str, x, y, 0 + 150 + 200, 0 + 150 - 20, direction, Color.FromArgb(215, Color.LightBlue), foreColor, False)
         End If
+
+        ' Drawn last: its row (py 85) overlaps the labels at py 90, which would cover the word.
+        drawAutoCompleteList(g, theFont, x, y, direction, backColor, foreColor, autoCompleteList)
     End Sub
 
 
