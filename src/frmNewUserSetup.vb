@@ -19,7 +19,7 @@ Public Class frmNewUserSetup
         End Sub
     End Structure
     ''' <summary>
-    ''' Closes GuideLeft, hides GuideRight and stops its poll timer so the main window does not
+    ''' Closes the about box, hides the overlay and stops its poll timer so the main window does not
     ''' react to presses during setup. FormClosing shows it again and restarts the timer.
     ''' </summary>
     Private Sub frmNewUserSetup_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
