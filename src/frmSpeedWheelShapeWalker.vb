@@ -39,8 +39,7 @@ Public Class frmSpeedWheelShapeWalker
     ''' </summary>
     Private Sub showCurrentSet()
         With My.Forms.frmSpeedWheelViewer
-            .selectedLeftWheel = .wheelSets.wheelSetList(.wheelSets.selectedSet).Wheels(0)
-            .selectedRightWheel = .wheelSets.wheelSetList(.wheelSets.selectedSet).Wheels(1)
+            .selectWheelSet(.wheelSets.selectedSet)
             .checkRightStickZ()
             .drawForm()
         End With

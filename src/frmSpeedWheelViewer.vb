@@ -835,7 +835,7 @@ Public Class frmSpeedWheelViewer
     ''' A bad index, such as 7 with fewer sets, falls back to set 0. If set 0 lacks two wheels, the
     ''' catch throws and the caller handles it.
     ''' </summary>
-    Private Sub selectWheelSet(ByVal setIndex As Integer)
+    Friend Sub selectWheelSet(ByVal setIndex As Integer)
         Try
             wheelSets.selectedSet = setIndex
             selectedLeftWheel = wheelSets.wheelSetList(wheelSets.selectedSet).Wheels(0)

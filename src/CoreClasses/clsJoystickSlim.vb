@@ -127,8 +127,9 @@ Namespace Global.CoreClasses
             For i As Integer = 0 To buttons.Length - 1
                 If buttons(i) Then list.Add("Button" & (i + 1))
             Next
-            If state.GetPointOfViewControllers()(0) >= 0 Then
-                list.Add("POV" & state.GetPointOfViewControllers()(0) \ 100)
+            Dim pointOfView As Integer = state.GetPointOfViewControllers()(0)
+            If pointOfView >= 0 Then
+                list.Add("POV" & pointOfView \ 100)
             End If
             addAxis(list, "XA", state.X)
             addAxis(list, "YA", state.Y)
