@@ -414,14 +414,16 @@ Partial Public Class clsWheel
         End If
 
         'Load the the document.
-        doc.Load(New StreamReader(sFile, System.Text.Encoding.GetEncoding("utf-16")))
+        Using reader As New StreamReader(sFile, System.Text.Encoding.GetEncoding("utf-16"))
+            doc.Load(reader)
+        End Using
 
         ' The file must contain a Wheels element. Its direct children are read in any order, Item
         ' elements as wheel spots and ButtonSpot elements as button spots. Other children are
         ' ignored.
         Dim top As XmlNode = doc.GetElementsByTagName("Wheels")(0)
 
-        If doc.ChildNodes.Count > 0 Then
+        If top IsNot Nothing Then
             For Each child As XmlNode In top.ChildNodes
 
 
@@ -505,9 +507,8 @@ Partial Public Class clsWheel
             Next
         End If
 
-        ' This is reached only after the document has loaded, so it returns True whenever the
-        ' document has any node.
-        If doc.ChildNodes.Count > 0 Then
+        ' True when the document held a Wheels element.
+        If top IsNot Nothing Then
 
             Return True
 

@@ -134,13 +134,12 @@ Public Class clsWheelSets
         Using reader As New StreamReader(sPath, System.Text.Encoding.GetEncoding("shift-jis"))
             theDoc.Load(reader)
         End Using
-        ' Without a wheelSetAllSets element this yields Nothing, and reading its children below
-        ' throws.
+        ' Without a wheelSetAllSets element this yields Nothing, and the set is left without wheels.
         theWheelNode = theDoc.GetElementsByTagName("wheelSetAllSets")(0)
 
 
 
-        If theDoc.ChildNodes.Count > 0 Then
+        If theWheelNode IsNot Nothing Then
 
 
             For Each wheelNodeChild As System.Xml.XmlNode In theWheelNode.ChildNodes
@@ -181,7 +180,7 @@ Public Class clsWheelSets
         End Try
 
 
-        If theDoc.ChildNodes.Count > 0 Then
+        If theWheelNode IsNot Nothing Then
             Return True
         Else
             Return False

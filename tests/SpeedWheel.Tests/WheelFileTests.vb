@@ -65,6 +65,15 @@ Public Class WheelFileTests
         sets.setSetName("Renamed")
         Assert.Equal("Renamed", sets.wheelSetList(1).Name)
         Assert.Equal(0, sets.getNextSet())
+
+        ' A set file without its root element gives a set without wheels, and the files after it still load.
+        Dim folder As String = SetFolder("One", "Two")
+        IO.File.WriteAllText(folder & "wheelSet0.xml", "<other/>")
+        Dim partly As New clsWheelSets
+        partly.LoadSetsAndWheels(folder, partly)
+        Assert.Empty(partly.wheelSetList(0).Wheels)
+        Assert.Equal("Two", partly.wheelSetList(1).Name)
+        Assert.False(partly.loadWheelMode(folder & "wheelSet0.xml", New clsWheelSets.WheelSet))
     End Sub
 
     <Fact>
@@ -91,6 +100,9 @@ Public Class WheelFileTests
         Assert.True(clsWheel.openUnicodeWheelUTF16(file, read))
         Assert.Equal(Describe(wheel), Describe(read))
         Assert.False(WithMessageBoxClosed(Function() clsWheel.openUnicodeWheelUTF16(file & ".none", New clsWheel)))
+        ' A file without the Wheels element is no wheel.
+        IO.File.WriteAllText(file, "<other/>", System.Text.Encoding.Unicode)
+        Assert.False(clsWheel.openUnicodeWheelUTF16(file, New clsWheel))
     End Sub
 
     ''' <summary>Runs call, closing the message box that it shows.</summary>
