@@ -122,9 +122,11 @@ Public Class frmSpeedWheelViewer
             End If
 
             ' Timers start only after the modal first-time dialog closes, so the stick is not
-            ' polled while it is being configured.
-            Me.PollTimer.Enabled = True
-            Me.GraphicsTimer.Enabled = True
+            ' polled while it is being configured, and only with both wheels, which they draw.
+            If selectedLeftWheel IsNot Nothing AndAlso selectedRightWheel IsNot Nothing Then
+                Me.PollTimer.Enabled = True
+                Me.GraphicsTimer.Enabled = True
+            End If
             Me.TopMost = True
 
             drawForm()
@@ -154,6 +156,8 @@ Public Class frmSpeedWheelViewer
                 wheelSets.getNextSet()
                 selectedLeftWheel = wheelSets.wheelSetList(wheelSets.selectedSet).Wheels(0)
                 selectedRightWheel = wheelSets.wheelSetList(wheelSets.selectedSet).Wheels(1)
+                WheelComplete()
+                checkRightStickZ()
 
             Catch ex As Exception
 

@@ -168,12 +168,18 @@ Public Class OverlayTests
         o.drawForm()
         o.Show()
         Dim first As String = o.wheelSets.getSetName()
+        ' The next set has no Z input: its right stick is read again and the word typed so far goes.
+        o.wheelSets.wheelSetList(1).Wheels(0).theListOfButtonSpots = New List(Of ButtonSpot)
+        SetField(o, "buffer", "he")
         Click(o, 300, 270)
         Assert.NotEqual(first, o.wheelSets.getSetName())
         Assert.Same(o.wheelSets.wheelSetList(1).Wheels(0), o.selectedLeftWheel)
+        Assert.True(o.enableZAxisRightStick)
+        Assert.Equal(String.Empty, Field(o, "buffer"))
         Click(o, 300, 270)
         Assert.Equal(first, o.wheelSets.getSetName())
         Assert.Same(o.wheelSets.wheelSetList(0).Wheels(1), o.selectedRightWheel)
+        Assert.False(o.enableZAxisRightStick)
 
         Click(o, 250, 230)
         Assert.True(CBool(Field(o, "clickerLocked")) AndAlso o.TopMost)
@@ -249,6 +255,10 @@ Public Class OverlayTests
         Assert.Same(o.wheelSets.wheelSetList(0).Wheels(0), o.selectedLeftWheel)
         Assert.Equal(names(o.selectedRightWheel), names(o.selectedLeftWheel))
         Assert.StartsWith("1 2 ", names(o.selectedLeftWheel))
+        ' The opened file is closed again, so a wheel can be saved back over it.
+        o.selectedLeftWheel.theListOfWheelSpots(0).ItemType = "saved"
+        Invoke(shape.SaveButton, "OnClick", EventArgs.Empty)
+        Assert.Contains("<Type>saved</Type>", File.ReadAllText(shape.WheelFileBox.Text))
     End Sub
 
 End Class
