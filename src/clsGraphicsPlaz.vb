@@ -18,14 +18,15 @@ Public NotInheritable Class clsGraphicsPlaz
     ''' </summary>
     Public Shared Sub drawRing(ByVal g As Graphics, ByVal color As Color, ByVal x As Integer, ByVal y As Integer,
                                ByVal outerWidth As Integer, ByVal outerHeight As Integer, ByVal innerWidth As Integer, ByVal innerHeight As Integer, ByVal fill As Boolean)
-        Dim ring As New GraphicsPath(FillMode.Alternate)
-        ring.AddEllipse(x - outerWidth \ 2, y - outerHeight \ 2, outerWidth, outerHeight)
-        ring.AddEllipse(x - innerWidth \ 2, y - innerHeight \ 2, innerWidth, innerHeight)
-        If fill Then
-            g.FillPath(New SolidBrush(color), ring)
-        Else
-            g.DrawPath(New Pen(color), ring)
-        End If
+        Using ring As New GraphicsPath(FillMode.Alternate), brush As New SolidBrush(color), pen As New Pen(color)
+            ring.AddEllipse(x - outerWidth \ 2, y - outerHeight \ 2, outerWidth, outerHeight)
+            ring.AddEllipse(x - innerWidth \ 2, y - innerHeight \ 2, innerWidth, innerHeight)
+            If fill Then
+                g.FillPath(brush, ring)
+            Else
+                g.DrawPath(pen, ring)
+            End If
+        End Using
     End Sub
 
     ''' <summary>
@@ -33,12 +34,13 @@ Public NotInheritable Class clsGraphicsPlaz
     ''' </summary>
     Public Shared Sub drawDirectionArrow(ByVal g As Graphics, ByVal text As String, ByVal font As Font, ByVal color As Color,
                                          ByVal x As Integer, ByVal y As Integer, ByVal direction As Direction)
-        Dim format As New StringFormat With {.Alignment = StringAlignment.Center, .LineAlignment = StringAlignment.Center}
-        Dim saved As GraphicsState = g.Save()
-        g.TranslateTransform(x, y)
-        g.RotateTransform(CInt(direction) * 45 - 90)
-        g.DrawString(text, font, New SolidBrush(color), 0, 0, format)
-        g.Restore(saved)
+        Using format As New StringFormat With {.Alignment = StringAlignment.Center, .LineAlignment = StringAlignment.Center}, brush As New SolidBrush(color)
+            Dim saved As GraphicsState = g.Save()
+            g.TranslateTransform(x, y)
+            g.RotateTransform(CInt(direction) * 45 - 90)
+            g.DrawString(text, font, brush, 0, 0, format)
+            g.Restore(saved)
+        End Using
     End Sub
 
 End Class

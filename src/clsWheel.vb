@@ -302,6 +302,7 @@ Partial Public Class clsWheel
             End If
 
         Next lngID
+        canvas.Dispose()
     End Sub
 
     ''' <summary>

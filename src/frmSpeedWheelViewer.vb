@@ -332,6 +332,8 @@ Public Class frmSpeedWheelViewer
         g.FillRectangle(theBrush, px, y + py + r, theSizeF.Width + 5, theSizeF.Height + 5)
 
         g.DrawString(theText, theFont, textBrush, px + 2, y + py + r + 2)
+        theBrush.Dispose()
+        textBrush.Dispose()
 
     End Sub
     Public Sub drawAutoCompleteList(ByRef g As Drawing.Graphics, ByVal thefont As Drawing.Font, ByVal centerX As Integer,
@@ -446,6 +448,8 @@ Public Class frmSpeedWheelViewer
         If drawDirectionArrow = True Then
             clsGraphicsPlaz.drawDirectionArrow(g, StringTable.cg(-945319174), theFont, color4, x, y, direction)
         End If
+        newBrush.Dispose()
+        g.Dispose()
 
     End Sub
 
@@ -473,6 +477,7 @@ Public Class frmSpeedWheelViewer
 
         'draw help text and other stuff
         drawGraphics(g, New Font(StringTable.cg(-945319181), 14), 0 + 120, 0 + 125, 125, Color.FromArgb(200, Color.LightGray), Color.FromArgb(150, Color.Black))
+        g.Dispose()
 
         'Set Screen Here
         SetBitmap(bmp)
