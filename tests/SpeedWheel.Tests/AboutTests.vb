@@ -6,8 +6,7 @@ Public Class AboutTests
     <Fact>
     Public Sub AboutShowsTitleAndVersionHandsEachLinkToTheDesktopAndCloses()
         ' A URL handler first on PATH that records what it is asked to open.
-        Dim folder As String = Path.Combine(Path.GetTempPath(), Path.GetRandomFileName())
-        Directory.CreateDirectory(folder)
+        Dim folder As String = NewFolder()
         Dim opened As String = Path.Combine(folder, "opened")
         File.WriteAllText(Path.Combine(folder, "xdg-open"), "#!/bin/sh" & vbLf & "echo ""$*"" >> '" & opened & "'" & vbLf)
         Process.Start("chmod", "+x " & Path.Combine(folder, "xdg-open")).WaitForExit()

@@ -12,6 +12,15 @@ Public Module Harness
     Public ReadOnly ShippedSet As String = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "wheelSet0.xml")
 
     ''' <summary>
+    ''' A new empty folder under the temporary folder, its path ending in a separator.
+    ''' </summary>
+    Public Function NewFolder() As String
+        Dim folder As String = Path.Combine(Path.GetTempPath(), Path.GetRandomFileName()) & Path.DirectorySeparatorChar
+        Directory.CreateDirectory(folder)
+        Return folder
+    End Function
+
+    ''' <summary>
     ''' A new folder holding one set file per name, each the shipped set renamed.
     ''' </summary>
     Public Function SetFolder(ParamArray names() As String) As String
@@ -22,8 +31,7 @@ Public Module Harness
             theSet.Name = name
             sets.wheelSetList.Add(theSet)
         Next
-        Dim folder As String = Path.Combine(Path.GetTempPath(), Path.GetRandomFileName()) & Path.DirectorySeparatorChar
-        Directory.CreateDirectory(folder)
+        Dim folder As String = NewFolder()
         sets.saveSetsAll(folder)
         Return folder
     End Function

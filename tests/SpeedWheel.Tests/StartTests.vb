@@ -4,8 +4,7 @@ Public Class StartTests
 
     <Fact>
     Public Sub StartLoadsTheShippedSetIsRefusedAndEnds()
-        Dim folder As String = Path.Combine(Path.GetTempPath(), Path.GetRandomFileName())
-        Directory.CreateDirectory(folder)
+        Dim folder As String = NewFolder()
         For Each name As String In {"SpeedWheel.exe", "SlimDX.dll", "wheelSet0.xml", "System.Resources.Extensions.dll", "System.Memory.dll",
                                     "System.Buffers.dll", "System.Numerics.Vectors.dll", "System.Runtime.CompilerServices.Unsafe.dll"}
             File.Copy(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, name), Path.Combine(folder, name))

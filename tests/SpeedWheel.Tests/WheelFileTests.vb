@@ -18,12 +18,6 @@ Public Class WheelFileTests
         Return String.Concat(sets.wheelSetList.Select(Function(s) s.Name & vbLf & Describe(s.Wheels(0)) & Describe(s.Wheels(1))))
     End Function
 
-    Private Shared Function NewFolder() As String
-        Dim folder As String = Path.Combine(Path.GetTempPath(), Path.GetRandomFileName()) & Path.DirectorySeparatorChar
-        Directory.CreateDirectory(folder)
-        Return folder
-    End Function
-
     <Fact>
     Public Sub SetFilesLoadInFileOrderAndSaveBackTheSameSets()
         Dim sets As New clsWheelSets
