@@ -8,7 +8,7 @@ Partial Class frmSpeedWheelViewer
     ''' <summary>
     ''' Capitals: while True the wheels type ShiftedFunctional.
     ''' </summary>
-    Private typeThatWheelIsCurrentlyPresentingToUsAWord As Boolean = False
+    Private capitalsIsEnabled As Boolean = False
 
     ''' <summary>
     ''' Shift for the next typed spot only.
@@ -18,7 +18,7 @@ Partial Class frmSpeedWheelViewer
     ''' <summary>
     ''' The keyword list that completions come from; empty until the keyword file is read.
     ''' </summary>
-    Private possKeywordsRevealer As String() = New String() {}
+    Private possibleKeywords As String() = New String() {}
 
     ''' <summary>
     ''' Records where the button went down, for the click regions and the drag.

@@ -2,13 +2,13 @@ Imports System.Drawing.Imaging
 Imports CoreClasses
 Public Class frmSpeedWheelViewer
 
-#Region "Constants"
+#Region "Movement"
 
     ''' <summary>
     ''' Holds the last direction as a number; checkForMovement compares against it to detect a
     ''' change.
     ''' </summary>
-    Private movementCounter As Double
+    Private lastDirectionNumber As Double
     Private previousMovement As Direction
 
 #End Region
@@ -85,7 +85,7 @@ Public Class frmSpeedWheelViewer
         End Try
 
         Try
-            checkJoystickButtonIsPresent()
+            loadKeywordList()
         Catch ex As Exception
 
         End Try
@@ -228,43 +228,43 @@ Public Class frmSpeedWheelViewer
 
 
     Private Sub drawGraphics(ByRef g As Graphics, ByVal theFont As Font, ByVal x As Integer, ByVal y As Integer,
-                             ByVal direction As Integer, ByVal backColor As Color, foreColor As Color)
+                             ByVal radius As Integer, ByVal backColor As Color, foreColor As Color)
 
         'write what set it is and whether or not capitals are on
-        If typeThatWheelIsCurrentlyPresentingToUsAWord = True Then
-            drawRectangleWithTextContainedInAutoLayouting(g, StringTable.cg(-945319115) & wheelSets.getSetName, theFont, x, y, 280, 10, direction, backColor, foreColor)
+        If capitalsIsEnabled = True Then
+            drawRectangleWithTextContainedInAutoLayouting(g, StringTable.cg(-945319115) & wheelSets.getSetName, theFont, x, y, 280, 10, radius, backColor, foreColor)
         Else
-            drawRectangleWithTextContainedInAutoLayouting(g, StringTable.cg(-945319139) & wheelSets.getSetName, theFont, x, y, 280, 10, direction, backColor, foreColor)
+            drawRectangleWithTextContainedInAutoLayouting(g, StringTable.cg(-945319139) & wheelSets.getSetName, theFont, x, y, 280, 10, radius, backColor, foreColor)
         End If
 
         'draw help message telling them what to do
-        drawRectangleWithTextContainedInAutoLayouting(g, StringTable.cg(-945319057), theFont, x, y, 0, 10, direction, backColor, foreColor)
-        drawRectangleWithTextContainedInAutoLayouting(g, StringTable.cg(-945323296), theFont, x, y, 130, 10, direction, backColor, foreColor)
+        drawRectangleWithTextContainedInAutoLayouting(g, StringTable.cg(-945319057), theFont, x, y, 0, 10, radius, backColor, foreColor)
+        drawRectangleWithTextContainedInAutoLayouting(g, StringTable.cg(-945323296), theFont, x, y, 130, 10, radius, backColor, foreColor)
 
-        drawRectangleWithTextContainedInAutoLayouting(g, StringTable.cg(-945319047), theFont, x, y, 0, 50, direction, backColor, foreColor)
+        drawRectangleWithTextContainedInAutoLayouting(g, StringTable.cg(-945319047), theFont, x, y, 0, 50, radius, backColor, foreColor)
 
         ' The tip shows for 20 seconds after tipStartupTime. GraphicsTimer redraws each second, so
         ' the tip disappears within a second of expiry even with no input. Clicking the tip line
         ' resets the time.
         If DateDiff(DateInterval.Second, tipStartupTime, Now) < 20 Then
-            drawRectangleWithTextContainedInAutoLayouting(g, tipText, theFont, x, y, 0, 155, direction, backColor, foreColor)
+            drawRectangleWithTextContainedInAutoLayouting(g, tipText, theFont, x, y, 0, 155, radius, backColor, foreColor)
         End If
 
         'write the title line and whether the clickers are locked
-        drawRectangleWithTextContainedInAutoLayouting(g, StringTable.cg(-945318992), theFont, x, y, 0, -30, direction, backColor, foreColor)
-        drawRectangleWithTextContainedInAutoLayouting(g, StringTable.cg(-945319029), theFont, x, y, 475, -30, direction, backColor, foreColor)
+        drawRectangleWithTextContainedInAutoLayouting(g, StringTable.cg(-945318992), theFont, x, y, 0, -30, radius, backColor, foreColor)
+        drawRectangleWithTextContainedInAutoLayouting(g, StringTable.cg(-945319029), theFont, x, y, 475, -30, radius, backColor, foreColor)
         If clickerLocked = True Then
-            drawRectangleWithTextContainedInAutoLayouting(g, StringTable.cg(-945319009), theFont, x, y, 0 + 218, -30, direction, backColor, foreColor)
+            drawRectangleWithTextContainedInAutoLayouting(g, StringTable.cg(-945319009), theFont, x, y, 0 + 218, -30, radius, backColor, foreColor)
         Else
-            drawRectangleWithTextContainedInAutoLayouting(g, StringTable.cg(-945318932), theFont, x, y, 0 + 218, -30, direction, backColor, foreColor)
+            drawRectangleWithTextContainedInAutoLayouting(g, StringTable.cg(-945318932), theFont, x, y, 0 + 218, -30, radius, backColor, foreColor)
         End If
 
         'draw the exit button
         drawRectangleWithTextContainedInAutoLayouting(g, StringTable.cg(-945320306), New Font(StringTable.cg(-945318942), 14, FontStyle.Bold), x, y, 0 + 490, 10,
-                                                      direction, backColor, foreColor, True)
+                                                      radius, backColor, foreColor, True)
 
 
-        Dim str As Font
+        Dim smallFont As Font
 
         Dim autoCompleteList As List(Of String) = New List(Of String)
         autoCompleteList.AddRange(bufferList.ToArray())
@@ -275,38 +275,38 @@ Public Class frmSpeedWheelViewer
         ' checkForButtons, checkForMovement and performButtonPress. Renaming a set changes its
         ' behaviour.
         If wheelSets.getSetName.ToUpper.Contains(StringTable.cg(-945318928)) Then
-            drawRectangleWithTextContainedInAutoLayouting(g, StringTable.cg(-945318972), theFont, x, y, 0, 0 + 120 - 30, direction, Color.FromArgb(150, 100, 100, 100), Color.White)
-            drawRectangleWithTextContainedInAutoLayouting(g, StringTable.cg(-945318955), theFont, x, y, 0 + 150, 0 + 120 - 30, direction, Color.FromArgb(150, 100, 100, 100), Color.White)
+            drawRectangleWithTextContainedInAutoLayouting(g, StringTable.cg(-945318972), theFont, x, y, 0, 0 + 120 - 30, radius, Color.FromArgb(150, 100, 100, 100), Color.White)
+            drawRectangleWithTextContainedInAutoLayouting(g, StringTable.cg(-945318955), theFont, x, y, 0 + 150, 0 + 120 - 30, radius, Color.FromArgb(150, 100, 100, 100), Color.White)
             If wheelSets.getSetName.ToUpper.Contains(StringTable.cg(-945319385)) Then
-                drawRectangleWithTextContainedInAutoLayouting(g, StringTable.cg(-945319367), theFont, x, y, 0, 0 + 150 - 30, direction, Color.FromArgb(150, 100, 100, 100), Color.White)
-                drawRectangleWithTextContainedInAutoLayouting(g, StringTable.cg(-945319416), theFont, x, y, 0 + 150, 0 + 150 - 30, direction, Color.FromArgb(150, 100, 100, 100), Color.White)
+                drawRectangleWithTextContainedInAutoLayouting(g, StringTable.cg(-945319367), theFont, x, y, 0, 0 + 150 - 30, radius, Color.FromArgb(150, 100, 100, 100), Color.White)
+                drawRectangleWithTextContainedInAutoLayouting(g, StringTable.cg(-945319416), theFont, x, y, 0 + 150, 0 + 150 - 30, radius, Color.FromArgb(150, 100, 100, 100), Color.White)
 
             End If
 
 
         Else
-            drawRectangleWithTextContainedInAutoLayouting(g, StringTable.cg(-945319400), theFont, x, y, 0, 0 + 120 - 30, direction, Color.FromArgb(225, 255, 228, 27), foreColor)
-            drawRectangleWithTextContainedInAutoLayouting(g, StringTable.cg(-945319407), theFont, x, y, 0 + 150, 0 + 120 - 30, direction, Color.FromArgb(225, 252, 246, 174), foreColor)
+            drawRectangleWithTextContainedInAutoLayouting(g, StringTable.cg(-945319400), theFont, x, y, 0, 0 + 120 - 30, radius, Color.FromArgb(225, 255, 228, 27), foreColor)
+            drawRectangleWithTextContainedInAutoLayouting(g, StringTable.cg(-945319407), theFont, x, y, 0 + 150, 0 + 120 - 30, radius, Color.FromArgb(225, 252, 246, 174), foreColor)
 
-            drawRectangleWithTextContainedInAutoLayouting(g, StringTable.cg(-945319318), theFont, x, y, 0, 0 + 150 - 30, direction, Color.FromArgb(225, 48, 17, 13), Color.White)
-            drawRectangleWithTextContainedInAutoLayouting(g, StringTable.cg(-945319325), theFont, x, y, 0 + 150, 0 + 150 - 30, direction, Color.FromArgb(225, 250, 164, 31), foreColor)
+            drawRectangleWithTextContainedInAutoLayouting(g, StringTable.cg(-945319318), theFont, x, y, 0, 0 + 150 - 30, radius, Color.FromArgb(225, 48, 17, 13), Color.White)
+            drawRectangleWithTextContainedInAutoLayouting(g, StringTable.cg(-945319325), theFont, x, y, 0 + 150, 0 + 150 - 30, radius, Color.FromArgb(225, 250, 164, 31), foreColor)
         End If
 
-        str = New Font(theFont.FontFamily, 7, FontStyle.Bold)
+        smallFont = New Font(theFont.FontFamily, 7, FontStyle.Bold)
         If wheelSets.getSetName.ToUpper.Contains(StringTable.cg(-945319385)) Then
-            drawRectangleWithTextContainedInAutoLayouting(g, StringTable.cg(-945319308), str, x, y, 0 + 150 + 205, 0 + 120 - 30, direction, Color.FromArgb(175, Color.LightYellow), foreColor, False)
-            drawRectangleWithTextContainedInAutoLayouting(g, StringTable.cg(-945319350), str, x, y, 0 + 150 + 245, 0 + 150 - 40, direction, Color.FromArgb(175, Color.Pink), foreColor, False)
-            drawRectangleWithTextContainedInAutoLayouting(g, StringTable.cg(-945319335), str, x, y, 0 + 150 + 180, 0 + 150 - 40, direction, Color.FromArgb(175, Color.LightGreen), foreColor, False)
-            drawRectangleWithTextContainedInAutoLayouting(g, StringTable.cg(-945319252), str, x, y, 0 + 150 + 200, 0 + 150 - 20, direction, Color.FromArgb(215, Color.LightBlue), foreColor, False)
+            drawRectangleWithTextContainedInAutoLayouting(g, StringTable.cg(-945319308), smallFont, x, y, 0 + 150 + 205, 0 + 120 - 30, radius, Color.FromArgb(175, Color.LightYellow), foreColor, False)
+            drawRectangleWithTextContainedInAutoLayouting(g, StringTable.cg(-945319350), smallFont, x, y, 0 + 150 + 245, 0 + 150 - 40, radius, Color.FromArgb(175, Color.Pink), foreColor, False)
+            drawRectangleWithTextContainedInAutoLayouting(g, StringTable.cg(-945319335), smallFont, x, y, 0 + 150 + 180, 0 + 150 - 40, radius, Color.FromArgb(175, Color.LightGreen), foreColor, False)
+            drawRectangleWithTextContainedInAutoLayouting(g, StringTable.cg(-945319252), smallFont, x, y, 0 + 150 + 200, 0 + 150 - 20, radius, Color.FromArgb(215, Color.LightBlue), foreColor, False)
         Else
-            drawRectangleWithTextContainedInAutoLayouting(g, StringTable.cg(-945319264), str, x, y, 0 + 150 + 205, 0 + 120 - 30, direction, Color.FromArgb(175, Color.LightYellow), foreColor, False)
-            drawRectangleWithTextContainedInAutoLayouting(g, StringTable.cg(-945317186), str, x, y, 0 + 150 + 235, 0 + 150 - 40, direction, Color.FromArgb(175, Color.Pink), foreColor, False)
-            drawRectangleWithTextContainedInAutoLayouting(g, StringTable.cg(-945319335), str, x, y, 0 + 150 + 180, 0 + 150 - 40, direction, Color.FromArgb(175, Color.LightGreen), foreColor, False)
-            drawRectangleWithTextContainedInAutoLayouting(g, StringTable.cg(-945319237), str, x, y, 0 + 150 + 200, 0 + 150 - 20, direction, Color.FromArgb(215, Color.LightBlue), foreColor, False)
+            drawRectangleWithTextContainedInAutoLayouting(g, StringTable.cg(-945319264), smallFont, x, y, 0 + 150 + 205, 0 + 120 - 30, radius, Color.FromArgb(175, Color.LightYellow), foreColor, False)
+            drawRectangleWithTextContainedInAutoLayouting(g, StringTable.cg(-945317186), smallFont, x, y, 0 + 150 + 235, 0 + 150 - 40, radius, Color.FromArgb(175, Color.Pink), foreColor, False)
+            drawRectangleWithTextContainedInAutoLayouting(g, StringTable.cg(-945319335), smallFont, x, y, 0 + 150 + 180, 0 + 150 - 40, radius, Color.FromArgb(175, Color.LightGreen), foreColor, False)
+            drawRectangleWithTextContainedInAutoLayouting(g, StringTable.cg(-945319237), smallFont, x, y, 0 + 150 + 200, 0 + 150 - 20, radius, Color.FromArgb(215, Color.LightBlue), foreColor, False)
         End If
 
         ' Drawn last: its row (py 85) overlaps the labels at py 90, which would cover the word.
-        drawAutoCompleteList(g, theFont, x, y, direction, backColor, foreColor, autoCompleteList)
+        drawAutoCompleteList(g, theFont, x, y, radius, backColor, foreColor, autoCompleteList)
     End Sub
 
 
@@ -316,10 +316,10 @@ Public Class frmSpeedWheelViewer
     ''' inset 2 px, so a 100 x 20 measure gives a 105 x 25 box.
     ''' </summary>
     Private Sub drawRectangleWithTextContainedInAutoLayouting(ByRef g As Graphics, ByVal theText As String, ByVal theFont As Font,
-                                                              ByVal x As Integer, ByVal y As Integer, ByVal px As Integer, ByVal py As Integer, ByVal r As Integer, ByVal fillColor1 As Color, ByVal fillColor2 As Color, Optional ByVal staticPosition As Boolean = False)
+                                                              ByVal x As Integer, ByVal y As Integer, ByVal px As Integer, ByVal py As Integer, ByVal r As Integer, ByVal fillColor As Color, ByVal textColor As Color, Optional ByVal staticPosition As Boolean = False)
 
-        Dim theBrush As SolidBrush = New SolidBrush(fillColor1)
-        Dim textBrush As SolidBrush = New SolidBrush(fillColor2)
+        Dim theBrush As SolidBrush = New SolidBrush(fillColor)
+        Dim textBrush As SolidBrush = New SolidBrush(textColor)
 
         If staticPosition = True Then
             r = 0
@@ -490,9 +490,7 @@ Public Class frmSpeedWheelViewer
     Public Sub checkForButtons(ByVal theWheel As clsWheel)
 
 
-        Dim listOfButtonPresses As List(Of String) = New List(Of String)
-
-        listOfButtonPresses = Joystick.getButtonsAndAxiesPressedList(Me.oldButtonStates, True, True)
+        Dim listOfButtonPresses As List(Of String) = Joystick.getButtonsAndAxiesPressedList(Me.oldButtonStates, True, True)
 
         'in a mouse set the clicker buttons press the mouse buttons
         If Me.wheelSets.getSetName.ToUpper.Contains(StringTable.cg(-945318928)) And clsWheel.isButtonDown(theWheel.theListOfButtonSpots, clsWheel.FindButtonPressFromButtonSpotName(theWheel.theListOfButtonSpots,
@@ -535,22 +533,21 @@ Public Class frmSpeedWheelViewer
         ' diagonal sends at once.
         Static lastPress As Date
 
-        Dim comp As String = String.Empty
         'get the movement name only if we are moving
 
         If Joystick.isMovement(Me.enableZAxisRightStick, -555, -555) Then
 
-            ' Captured before movementCounter changes, so the form redraws only when the direction
+            ' Captured before lastDirectionNumber changes, so the form redraws only when the direction
             ' does, not on every 10 ms poll.
-            Dim prevMov As Direction = CType(movementCounter, Direction)
+            Dim prevMov As Direction = CType(lastDirectionNumber, Direction)
 
             clickerLocation = Joystick.stickMoved(Me.enableZAxisRightStick)
 
-            movementCounter = Joystick.movementDirection(clickerLocation)
+            lastDirectionNumber = Joystick.movementDirection(clickerLocation)
 
             previousMovement = clsJoystickSlim.getDirectionName(Joystick.movementDirection(clickerLocation))
 
-            If prevMov <> movementCounter Then
+            If prevMov <> lastDirectionNumber Then
                 Me.drawForm()
             End If
 
@@ -681,11 +678,11 @@ Public Class frmSpeedWheelViewer
         'lets specify we are typing
         Dim probableBufferContent As String = String.Empty
 
-        ' This first lookup (False, 0) only decides whether the spot types a wheel letter.
-        Dim indexOfValidButtonPress As Long = clsWheel.FindButtonPressIndex(theButtonCode, theWheel.theListOfButtonSpots, False, 0)
+        ' This first lookup (False, KeyboardOnly) only decides whether the spot types a wheel letter.
+        Dim indexOfValidButtonPress As Integer = clsWheel.FindButtonPressIndex(theButtonCode, theWheel.theListOfButtonSpots, False, ButtonMode.KeyboardOnly)
 
         'ok if typing is enabled and we press on a button that does have a wheel under it
-        If Me.wheelSets.getSetName.ToUpper.Contains(StringTable.cg(-945318928)) = False And typingEnabled = True AndAlso indexOfValidButtonPress > -1 AndAlso theWheel.theListOfButtonSpots(CInt(indexOfValidButtonPress)).Functional.ToUpper.Contains(StringTable.cg(-945320413)) Then
+        If Me.wheelSets.getSetName.ToUpper.Contains(StringTable.cg(-945318928)) = False And typingEnabled = True AndAlso indexOfValidButtonPress > -1 AndAlso theWheel.theListOfButtonSpots(indexOfValidButtonPress).Functional.ToUpper.Contains(StringTable.cg(-945320413)) Then
 
             Dim index As Integer = clsWheel.FindWheellIndex(theButtonCode, previousMovement, theWheel)
 
@@ -693,7 +690,7 @@ Public Class frmSpeedWheelViewer
 
                 ' Capitals or a one-shot shift picks ShiftedFunctional. Shift is cleared right
                 ' after, so it covers one spot only.
-                If typeThatWheelIsCurrentlyPresentingToUsAWord = True Or shiftIsEnabled = True Then
+                If capitalsIsEnabled = True Or shiftIsEnabled = True Then
                     probableBufferContent = theWheel.theListOfWheelSpots(index).ShiftedFunctional
                 Else
                     probableBufferContent = theWheel.theListOfWheelSpots(index).Functional
@@ -717,7 +714,7 @@ Public Class frmSpeedWheelViewer
                     buffer = buffer & theWheel.theListOfWheelSpots(index).Functional
 
                     'add a buffer list containing every word that is partially or complete that the user might be trying to type
-                    bufferList = findWordsInListBeggining(buffer, possKeywordsRevealer, 3)
+                    bufferList = findWordsInListBeggining(buffer, possibleKeywords, 3)
 
                 End If
 
@@ -728,29 +725,29 @@ Public Class frmSpeedWheelViewer
         ' The lookup is redone with arguments chosen by set type, so the index from the typing
         ' step is not reused below.
         If Me.wheelSets.getSetName.ToUpper.Contains(StringTable.cg(-945318928)) And Not Me.wheelSets.getSetName.ToUpper.Contains(StringTable.cg(-945319385)) Then
-            indexOfValidButtonPress = clsWheel.FindButtonPressIndex(theButtonCode, theWheel.theListOfButtonSpots, True, 3)
+            indexOfValidButtonPress = clsWheel.FindButtonPressIndex(theButtonCode, theWheel.theListOfButtonSpots, True, ButtonMode.Both)
         ElseIf Me.wheelSets.getSetName.ToUpper.Contains(StringTable.cg(-945319385)) Then
-            indexOfValidButtonPress = clsWheel.FindButtonPressIndex(theButtonCode, theWheel.theListOfButtonSpots, True, 4)
+            indexOfValidButtonPress = clsWheel.FindButtonPressIndex(theButtonCode, theWheel.theListOfButtonSpots, True, ButtonMode.ScrollOnly)
         Else
-            indexOfValidButtonPress = clsWheel.FindButtonPressIndex(theButtonCode, theWheel.theListOfButtonSpots, False, 0)
+            indexOfValidButtonPress = clsWheel.FindButtonPressIndex(theButtonCode, theWheel.theListOfButtonSpots, False, ButtonMode.KeyboardOnly)
         End If
         If indexOfValidButtonPress > -1 And typingEnabled = True Then
 
             'toggle capitals
-            If theWheel.theListOfButtonSpots(CInt(indexOfValidButtonPress)).Functional.ToUpper.Contains(StringTable.cg(-945317273)) Then
+            If theWheel.theListOfButtonSpots(indexOfValidButtonPress).Functional.ToUpper.Contains(StringTable.cg(-945317273)) Then
                 ' Capitals toggles and stays on until pressed again; shift, set below, lasts one
                 ' typed spot.
-                typeThatWheelIsCurrentlyPresentingToUsAWord = Not typeThatWheelIsCurrentlyPresentingToUsAWord
+                capitalsIsEnabled = Not capitalsIsEnabled
             End If
 
-            If theWheel.theListOfButtonSpots(CInt(indexOfValidButtonPress)).Functional.ToUpper.Contains(StringTable.cg(-945319482)) Then
+            If theWheel.theListOfButtonSpots(indexOfValidButtonPress).Functional.ToUpper.Contains(StringTable.cg(-945319482)) Then
                 shiftIsEnabled = True
             End If
 
             ' This is an exact match, but the word-end check below uses Contains. A spot equal to
             ' this value presses space (32 down, then flag 2 for key up), sends its KeyStrokes and
             ' ends the word.
-            If theWheel.theListOfButtonSpots(CInt(indexOfValidButtonPress)).Functional.ToUpper() = StringTable.cg(-945319237) Then
+            If theWheel.theListOfButtonSpots(indexOfValidButtonPress).Functional.ToUpper() = StringTable.cg(-945319237) Then
                 'press and release the space key
                 API.keybd_event(32, 0, 0, 0)
                 API.keybd_event(32, 0, 2, 0)
@@ -759,12 +756,12 @@ Public Class frmSpeedWheelViewer
 
             ' Spots whose function names typing were handled in the typing step, so their
             ' KeyStrokes are not sent here.
-            If theWheel.theListOfButtonSpots(CInt(indexOfValidButtonPress)).Functional.ToUpper.Contains(StringTable.cg(-945320413)) = False Then
+            If theWheel.theListOfButtonSpots(indexOfValidButtonPress).Functional.ToUpper.Contains(StringTable.cg(-945320413)) = False Then
                 'when you lift your finger off do this
-                SendKeys.SendWait(theWheel.theListOfButtonSpots(CInt(indexOfValidButtonPress)).KeyStrokes)
+                SendKeys.SendWait(theWheel.theListOfButtonSpots(indexOfValidButtonPress).KeyStrokes)
 
                 'ok clear the screen
-                If theWheel.theListOfButtonSpots(CInt(indexOfValidButtonPress)).Functional.ToUpper.Contains(StringTable.cg(-945319237)) Or theWheel.theListOfButtonSpots(CInt(indexOfValidButtonPress)).Functional.ToUpper.Contains(StringTable.cg(-945317186)) Then
+                If theWheel.theListOfButtonSpots(indexOfValidButtonPress).Functional.ToUpper.Contains(StringTable.cg(-945319237)) Or theWheel.theListOfButtonSpots(indexOfValidButtonPress).Functional.ToUpper.Contains(StringTable.cg(-945317186)) Then
                     'end the current word
 
                     WheelComplete()
@@ -813,22 +810,22 @@ Public Class frmSpeedWheelViewer
 
     End Sub
 
-    Private Sub checkJoystickButtonIsPresent()
+    Private Sub loadKeywordList()
 
         Dim keyWordsText As String = String.Empty
 
         Try
             Dim filePathSpot As String = My.Application.Info.DirectoryPath & StringTable.cg(-945319462)
 
-            Dim string3 As String = String.Empty
+            Dim errorInfo As String = String.Empty
 
             'get the keywords they use
-            keyWordsText = fileManipulation.GetFileContents(filePathSpot, string3)
+            keyWordsText = fileManipulation.GetFileContents(filePathSpot, errorInfo)
 
             ' Splits on line feed only, so keywords from a CRLF file keep a trailing carriage
-            ' return. If the file cannot be read, the error is ignored and possKeywordsRevealer is
+            ' return. If the file cannot be read, the error is ignored and possibleKeywords is
             ' left as it was.
-            possKeywordsRevealer = keyWordsText.Split(vbLf.ToCharArray)
+            possibleKeywords = keyWordsText.Split(vbLf.ToCharArray)
 
         Catch ex2 As Exception
 
@@ -856,11 +853,11 @@ Public Class frmSpeedWheelViewer
         End Try
     End Sub
 
-    Private Sub sendAKey(ByVal numWheels As Integer, ByRef listOfStuff As List(Of String), ByRef buffer As String)
+    Private Sub sendAKey(ByVal entryIndex As Integer, ByRef completionList As List(Of String), ByRef buffer As String)
         Try
             'type the command
 
-            SendKeys.SendWait(listOfStuff(numWheels).Substring(buffer.Length).Replace(StringTable.cg(-945319475), String.Empty))
+            SendKeys.SendWait(completionList(entryIndex).Substring(buffer.Length).Replace(StringTable.cg(-945319475), String.Empty))
             ' Only the part of the completion beyond what is already typed is sent: entry "hello"
             ' with buffer "he" sends "llo". An index out of range or a buffer longer than the
             ' entry throws and is ignored. buffer here is the caller's ByRef variable, while

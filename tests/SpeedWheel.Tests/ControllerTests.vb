@@ -88,7 +88,7 @@ Public Class ControllerTests
     <Fact>
     Public Sub StickAndRingButtonTypeTheSpotAndTheWordGetsCompletions()
         Dim overlay As SpeedWheel.frmSpeedWheelViewer = Typing("Letters")
-        Harness.SetField(overlay, "possKeywordsRevealer", New String() {"ddt", "odd", "DDR", "dd", "ddx"})
+        Harness.SetField(overlay, "possibleKeywords", New String() {"ddt", "odd", "DDR", "dd", "ddx"})
         Stick(overlay, 1000, 0)
         Dim shown As Image = overlay.BackgroundImage
         Poll(overlay)

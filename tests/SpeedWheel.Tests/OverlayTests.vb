@@ -129,11 +129,11 @@ Public Class OverlayTests
 
         Dim nameBox As New Rectangle(280, 260, 300, 25), lockBox As New Rectangle(218, 220, 120, 25)
         Dim name As Integer() = Pixels(Drawn(o), nameBox), lock As Integer() = Pixels(Drawn(o), lockBox)
-        SetField(o, "typeThatWheelIsCurrentlyPresentingToUsAWord", True)
+        SetField(o, "capitalsIsEnabled", True)
         o.drawForm()
         Assert.NotEqual(name, Pixels(Drawn(o), nameBox))
         Assert.Equal(lock, Pixels(Drawn(o), lockBox))
-        SetField(o, "typeThatWheelIsCurrentlyPresentingToUsAWord", False)
+        SetField(o, "capitalsIsEnabled", False)
         SetField(o, "clickerLocked", True)
         o.drawForm()
         Assert.Equal(name, Pixels(Drawn(o), nameBox))
