@@ -241,10 +241,10 @@ Partial Public Class clsWheel
         ' List position defines the layout. Spot i gets direction i Mod 8 and ring i \ 8, so every
         ' eight consecutive spots form one ring. These values are written back onto the spots and
         ' FindWheellIndex relies on them, so the wheel must be drawn before it is searched.
-        For Each lngID In wheelList
+        For Each theSpot In wheelList
 
-            lngID.theDirection = CInt(thisAngle)
-            lngID.RingNumber = CInt(thisLevel)
+            theSpot.theDirection = CInt(thisAngle)
+            theSpot.RingNumber = CInt(thisLevel)
 
             Dim center As Point = New Point(centerX, centerY)
 
@@ -283,16 +283,16 @@ Partial Public Class clsWheel
             ' Scroll-game and alternate-wheel layouts show the item type. All other layouts show
             ' the spot's own name.
             If AppState.IsForScrollGames Or AppState.IsForAlternateWheel Then
-                theText = lngID.ItemType
+                theText = theSpot.ItemType
             Else
-                theText = lngID.buttonSpotName
+                theText = theSpot.buttonSpotName
             End If
 
 
             ' Width and height are twice (1.5 + level) ring widths, so with a ring width of 50
             ' ring 0 uses 150 and ring 1 uses 250. The angle passed is the step's 45 degrees plus
             ' 90.
-            DrawTextAdvanced.DrawTextArc(canvas, theText, theFont, textColor, CLng(centerX - 0), CLng(centerY + 0), ((radiusPerCircle / 2) + (radiusPerCircle) + (radiusPerCircle * thisLevel)) * 2, ((radiusPerCircle / 2) + (radiusPerCircle) + (radiusPerCircle * thisLevel)) * 2, DrawTextAdvanced.Direction.Clockwise, DrawTextAdvanced.Orientation.BottomTop, ((thisAngle * 45) + 90), ReverseText, 0, 1.1)
+            DrawTextAdvanced.DrawTextArc(canvas, theText, theFont, textColor, centerX, centerY, ((radiusPerCircle / 2) + (radiusPerCircle) + (radiusPerCircle * thisLevel)) * 2, ((radiusPerCircle / 2) + (radiusPerCircle) + (radiusPerCircle * thisLevel)) * 2, DrawTextAdvanced.Direction.Clockwise, DrawTextAdvanced.Orientation.BottomTop, ((thisAngle * 45) + 90), ReverseText, 0, 1.1)
 
             thisAngle = thisAngle + 1
 
@@ -301,7 +301,7 @@ Partial Public Class clsWheel
                 thisLevel = thisLevel + 1
             End If
 
-        Next lngID
+        Next theSpot
         canvas.Dispose()
     End Sub
 

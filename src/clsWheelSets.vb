@@ -104,15 +104,15 @@ Public Class clsWheelSets
         ' Load all the set files from folder into sets and wheel sets: saveSetsAll names them
         ' wheelSet<n>.xml, and the controller settings (joystickXml.xml) sit in the same folder
 
-        Dim di As String() = Directory.GetFiles(sPath, "wheelSet*.xml")
+        Dim setFiles As String() = Directory.GetFiles(sPath, "wheelSet*.xml")
         ' By name, as Windows lists them: Mono lists a folder in the file system's own order.
-        Array.Sort(di)
+        Array.Sort(setFiles)
 
 
         ' Each file becomes one set appended to the current list, which is not cleared first.
-        For i As Integer = 0 To di.Length - 1
+        For i As Integer = 0 To setFiles.Length - 1
             Dim theSet As New WheelSet
-            loadWheelMode(di(i), theSet)
+            loadWheelMode(setFiles(i), theSet)
             wheelSetList.Add(theSet)
 
         Next
