@@ -12,9 +12,9 @@ Public Class frmNewUserSetup
         Public AssignedInput As String
         Public SpotName As String
         Public TargetLabel As Windows.Forms.Label
-        Public Sub New(ByVal lhs As String, ByVal rhs As String, ByVal labelItem As Windows.Forms.Label)
-            SpotName = rhs
-            Caption = lhs
+        Public Sub New(ByVal theCaption As String, ByVal theSpotName As String, ByVal labelItem As Windows.Forms.Label)
+            SpotName = theSpotName
+            Caption = theCaption
             TargetLabel = labelItem
         End Sub
     End Structure
