@@ -77,11 +77,11 @@ Public Class clsWheelSets
         Dim theAnswer As Boolean = False
 
 
-        ' Only the first wheel is checked. Any plus value containing Z counts, so the RZA test
+        ' Only the first wheel is checked. Any joystick name containing Z counts, so the RZA test
         ' never changes the result.
         For Each but In wheelSetList(selectedSet).Wheels(0).theListOfButtonSpots
 
-            If but.plus.Contains("RZA") Or but.plus.Contains("Z") Then
+            If but.buttonJoystickName.Contains("RZA") Or but.buttonJoystickName.Contains("Z") Then
                 theAnswer = True
             End If
         Next

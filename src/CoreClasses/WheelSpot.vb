@@ -67,7 +67,7 @@ Namespace Global.CoreClasses
 
     ''' <summary>
     ''' Ties a named spot (such as "Ring 2" or "TRIGGER_LEFT") to a controller input. Functional
-    ''' and KeyStrokes are buttonSpotNameUC; Caption and plus are the input's name, buttonJoystickName;
+    ''' and KeyStrokes are buttonSpotNameUC; Caption is the input's name, buttonJoystickName;
     ''' ButtonImg is the spot's name.
     ''' </summary>
     Public Class ButtonSpot
@@ -96,12 +96,6 @@ Namespace Global.CoreClasses
             Set(ByVal value As String)
                 buttonJoystickName = value
             End Set
-        End Property
-
-        Public ReadOnly Property plus As String
-            Get
-                Return buttonJoystickName
-            End Get
         End Property
 
         Public ReadOnly Property ButtonImg As String

@@ -3,7 +3,7 @@ Imports System.Runtime.InteropServices
 Imports SlimDX.DirectInput
 
 ''' <summary>
-''' Jobs 4 and 5: typing with the controller, and mouse sets, through the overlay's poll.
+''' Typing with the controller, and mouse sets, through the overlay's poll.
 ''' </summary>
 Public Class ControllerTests
 
